@@ -1,0 +1,4 @@
+Imports System.Media
+Partial Public Class Main
+    Inherits System.Windows.Forms.Form
+End Class
