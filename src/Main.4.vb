@@ -261,6 +261,7 @@ Partial Public Class Main
         '
         Me.grdStatus.AlternatingBackColor = System.Drawing.SystemColors.InactiveCaptionText
         Me.grdStatus.CaptionText = "Status"
+        Me.grdStatus.ContextMenu = Me.mnuStatus
         Me.grdStatus.DataMember = ""
         Me.grdStatus.Dock = System.Windows.Forms.DockStyle.Fill
         Me.grdStatus.HeaderForeColor = System.Drawing.SystemColors.ControlText
@@ -987,7 +988,6 @@ Partial Public Class Main
         Me.Controls.Add(Me.MenuStrip1)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedSingle
         Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
-        Me.Menu = Me.mnuServerMonitor
         Me.Name = "ServerMonitor"
         Me.Text = "ServerMonitor"
         tbStPlayers.ResumeLayout(False)

@@ -43,7 +43,7 @@ Partial Public Class Main
     Private Sub ServerMonitor_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         If TimesUp() Then
             Me.Close()
-
+            Exit Sub
         End If
         Dim sDate As String = ""
         Dim sTime As String = ""
@@ -84,7 +84,130 @@ Partial Public Class Main
             tabMain.SelectTab("tabLog")
         End If
     End Sub
+    ''' <summary>
+    ''' Loads the server list and checks its default entry, whose name and password are handed
+    ''' back with its address and port.
+    ''' </summary>
+    Private Function FireItUp(ByRef sIP As String, ByRef iPort As Integer, ByRef sPass As String, _
+                              ByRef sName As String, ByRef sErrorMessage As String, _
+                              ByRef iErrorCode As Integer) As Boolean
+        If Not ReLoadServerList(sServerList) Then
+            sErrorMessage = "No server list could be read."
+            Return False
+        End If
+        For Each dr In dtServerList.Rows
+            If LCase(dr("default").ToString) = "yes" Then
+                sPass = dr("password").ToString
+                sName = dr("name").ToString
+                Return ChangeServer(dr("address").ToString, sPass, sIP, iPort, sErrorMessage, iErrorCode)
+            End If
+        Next
+        sErrorMessage = "No server in " & sServerList & " is the default."
+        Return False
+    End Function
+    ''' <summary>
+    ''' The address must pass ProcessAddress and the server must answer getstatus.
+    ''' </summary>
+    Private Function ChangeServer(ByVal sAddress As String, ByVal sPassword As String, _
+                                  ByRef sIP As String, ByRef iPort As Integer, _
+                                  ByRef sErrorMessage As String, ByRef iErrorCode As Integer) As Boolean
+        If Not ProcessAddress(sAddress, sIP, iPort, sErrorMessage) Then Return False
+        Dim usGetStatus As New UDPSocket(sIP, iPort, "getstatus")
+        If Not usGetStatus.Success Then
+            sErrorMessage = "No response from " & sAddress & "."
+            iErrorCode = usGetStatus.ErrorCode
+            Return False
+        End If
+        Return True
+    End Function
+    Private Sub SetMasters(ByVal sIP As String, ByVal iPort As Integer, ByVal sPass As String, ByVal sName As String)
+        MasterIPAddress = sIP
+        MasterIPPort = iPort
+        MasterPassword = sPass
+        MasterName = sName
+    End Sub
+    Private Sub SetCaption(ByVal sName As String)
+        Me.Text = sProgramName & " - " & sName
+        txtConfigName.Text = sName
+    End Sub
+    Private Sub DebugLogHeader(ByVal sIP As String, ByVal iPort As Integer, ByVal sPass As String, _
+                               ByVal sName As String, ByRef sDebugHeader As String)
+        sDebugHeader = sProgramName & " " & sProgramVersion & vbCrLf & "Started: " & Now.ToString & vbCrLf & _
+                       "Server: " & sName & " (" & sIP & ":" & iPort & ")"
+    End Sub
+    ''' <summary>
+    ''' One poll. getstatus fills the server info, player and header tables, then rcon status
+    ''' fills the status table. Only a server that does not answer getstatus fails the poll.
+    ''' </summary>
+    Private Function ControlLoop(ByVal sIPAddress As String, ByVal iIPPort As Integer, ByVal sPassword As String, _
+                                 ByRef sErrorMessage As String, ByRef iErrorCode As Integer, _
+                                 ByRef sReturnGetStatus As String, ByRef sReturnStatus As String) As Boolean
+        Try
+            Dim usGetStatus As New UDPSocket(sIPAddress, iIPPort, "getstatus")
+            bUDPSucess = usGetStatus.Success
+            If Not bUDPSucess Then
+                sErrorMessage = "No response from " & sIPAddress & ":" & iIPPort & "."
+                iErrorCode = usGetStatus.ErrorCode
+                Return False
+            End If
+            sReturnGetStatus = usGetStatus.ReturnData
+            sUDPPing = usGetStatus.Ping
+            ' Line 0 is the response header and line 1 the \cvar\value pairs. One line a player
+            ' follows, and the last line feed leaves an empty string.
+            Dim sLines() As String = Split(sReturnGetStatus, ControlChars.Lf)
+            sCvarArray = sLines(1)
+            iPCount = UBound(sLines) - 2
+            Dim sPairs() As String = Split(Mid(sCvarArray, 2), "\")
+            _dtServerInfo.BeginLoadData()
+            For i As Integer = 0 To UBound(sPairs) - 1 Step 2
+                _dtServerInfo.LoadDataRow(New Object() {sPairs(i), sPairs(i + 1)}, True)
+            Next
+            _dtServerInfo.LoadDataRow(New Object() {"ping", sUDPPing}, True)
+            _dtServerInfo.LoadDataRow(New Object() {"rawping", sUDPPing}, True)
+            _dtServerInfo.EndLoadData()
+            Add_dtPlayers(sReturnGetStatus)
+            Add_dtInfo()
+            Dim usStatus As New UDPSocket(sIPAddress, iIPPort, "RCON " & sPassword & " status", True)
+            bRCONFailed = False
+            ' ParseStatus reads the reply with its bare line feeds, which PreParseStatus keeps.
+            If PreParseStatus(usStatus.ReturnData, sReturnStatus) Then ParseStatus(sUDPRetrunData)
+            ProcessRCONFailed()
+            iTimeOutCount = 0
+            Return True
+        Catch ex As Exception
+            Console.WriteLine(ex.ToString)
+            sErrorMessage = ex.Message
+            Return False
+        End Try
+    End Function
+    Private Sub SetMainTimer()
+        MainTimer.Interval = 5000
+        MainTimer.Start()
+    End Sub
+    Private Sub StartMainTimer()
+        MainTimer.Start()
+    End Sub
+    Private Sub StopMainTimer()
+        MainTimer.Stop()
+    End Sub
+    ''' <summary>
+    ''' Mode 0 logs a good poll, 1 a failed start or server change, 2 a failed poll.
+    ''' </summary>
+    Private Sub WriteErrors(ByVal sTick As String, ByVal sPing As String, ByVal sMessage As String, _
+                            ByVal iCode As Integer, ByVal iMode As Integer)
+        Select Case iMode
+            Case 0
+                OutputToDebugConsole(Now.ToString & " Poll " & sTick & ": " & iPCount & " players, ping " & sPing & " ms.")
+            Case 1
+                OutputToDebugConsole(Now.ToString & " No server set: " & sMessage & " (error " & iCode & ")")
+            Case 2
+                OutputToDebugConsole(Now.ToString & " Poll " & sTick & " failed: " & sMessage & " (error " & iCode & ")")
+        End Select
+    End Sub
 #End Region
+    Private Sub ChangePingTo(ByVal sPing As String)
+        txtPing.Text = sPing
+    End Sub
     ''' <summary>
     ''' This counts failed polls. Counts from iTimeOutMin up to iTimeOutMax - 1 only show the count.
     ''' Exactly iTimeOutMax also clears the status and player tables. Higher counts do nothing, so
@@ -255,6 +378,24 @@ Partial Public Class Main
     Private Sub cmdWriteServerList_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdWriteServerList.Click
         Call WriteXML(dsServerList, sServerList)
     End Sub
+    ''' <summary>
+    ''' Reads the list anew into dsServerList and shows its "serverlist" table in grdServerList.
+    ''' </summary>
+    Private Function ReLoadServerList(ByVal sPath As String) As Boolean
+        If Not FileExists(sPath) Then
+            OutputToDebugConsole("Server list not found: " & sPath)
+            Return False
+        End If
+        dsServerList.Reset()
+        dsServerList.ReadXml(sPath)
+        dtServerList = dsServerList.Tables("serverlist")
+        grdServerList.DataSource = dtServerList
+        cmdSetServer.Enabled = True
+        Return True
+    End Function
+    Private Sub WriteXML(ByVal dsData As DataSet, ByVal sPath As String)
+        dsData.WriteXml(sPath)
+    End Sub
 #End Region
 #Region " Console Input Output "
     ''' <summary>
@@ -289,6 +430,9 @@ Partial Public Class Main
             Return False
 
         End Try
+    End Function
+    Private Function InputData(ByVal sPrompt As String, ByVal sTitle As String) As String
+        Return InputBox(sPrompt, sTitle)
     End Function
     Private Function ParseReturnData(ByVal DataString As String) As String
         '=========================================================================================================================
@@ -421,7 +565,7 @@ Partial Public Class Main
     Private Sub mnuMapRestart_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuMapRestart.Click
         SendReceiveConsole("map_restart", True, False)
     End Sub
-    Private Sub mnuNextMap_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuMapRestart.Click
+    Private Sub mnuNextMap_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuNextMap.Click
         SendReceiveConsole("vstr nextmap", True, False)
     End Sub
     Private Sub mnuKillServer_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuKillServer.Click
@@ -430,7 +574,7 @@ Partial Public Class Main
     Private Sub mnuQuitServer_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuQuitServer.Click
         SendReceiveConsole("quit", True, True)
     End Sub
-    Private Sub mnuSayToAll_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub mnuSayToAll_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuSayToAll.Click
         SendReceiveConsole("svsay " & InputData("Type a message to send to the server below", "Server Say To All"), True, False)
     End Sub
 #End Region
@@ -503,27 +647,50 @@ Partial Public Class Main
                 SendReceiveConsole("forceteam " & sSlot & " blue", True, True)
             Case "verbal"
                 If BOTCommandError(sAddress) Then Exit Sub
+                SendReceiveConsole("svsay To " & sName & "^7 ;This is warning 1.", True, False)
             Case "verbalspec"
                 If BOTCommandError(sAddress) Then Exit Sub
+                SendReceiveConsole("svsay To " & sName & "^7 ;This is warning 2, you are moved to spectator.", True, False)
+                SendReceiveConsole("forceteam " & sSlot & " spectator", True, True)
             Case "verbalkick"
                 If BOTCommandError(sAddress) Then Exit Sub
+                SendReceiveConsole("svsay To " & sName & "^7 ;This is warning 3, you are kicked.", True, False)
+                SendReceiveConsole("clientkick " & sSlot, True, True)
             Case "verbalbankick"
                 If BOTCommandError(sAddress) Then Exit Sub
+                SendReceiveConsole("svsay To " & sName & "^7 ;This is warning 4, you are banned and kicked.", True, False)
+                SendReceiveConsole("addip " & sAddress, True, True)
+                SendReceiveConsole("clientkick " & sSlot, True, True)
             Case "svsaytoall"
                 sStub = InputBox("What do you want to say to " & sName & " ?")
+                SendReceiveConsole("svsay " & sStub, True, False)
             Case "svsaytoplayer"
                 If BOTCommandError(sAddress) Then Exit Sub
                 sStub = InputBox("What do you want to say to " & sName & " ?")
+                SendReceiveConsole("svsay To " & sName & "^7 ;" & sStub, True, False)
             Case "ban"
                 If BOTCommandError(sAddress) Then Exit Sub
+                SendReceiveConsole("addip " & sAddress, True, True)
             Case "kick"
                 SendReceiveConsole("clientkick " & sSlot, True, True)
             Case "bankick"
                 If BOTCommandError(sAddress) Then Exit Sub
+                SendReceiveConsole("addip " & sAddress, True, True)
+                SendReceiveConsole("clientkick " & sSlot, True, True)
             Case "unban"
                 If BOTCommandError(sAddress) Then Exit Sub
+                SendReceiveConsole("removeip " & sAddress, True, True)
         End Select
     End Sub
+    ''' <summary>
+    ''' ParseStatus writes "-" as a bot's address. Commands that need an address are refused for
+    ''' bots with a message, and True is returned.
+    ''' </summary>
+    Private Function BOTCommandError(ByVal sAddress As String) As Boolean
+        If sAddress <> "-" Then Return False
+        MsgBox("This command can not be used on a BOT.", MsgBoxStyle.Exclamation, sMsgTitle)
+        Return True
+    End Function
 #End Region
 #End Region
 #Region " Process IP Address "

@@ -2,11 +2,54 @@ Imports System.Text
 Partial Public Class Main
     Inherits System.Windows.Forms.Form
 
-    Private WithEvents dtServerInfo As DataTable
-    Private dtStatus As DataTable
+    Private WithEvents _dtServerInfo As DataTable
 
 
 #Region "Data Table"
+
+    ''' <summary>
+    ''' Makes the tables behind the grids and the header. Each is named as its grid style's
+    ''' MappingName, and its columns lie in the order the code loads them.
+    ''' </summary>
+    Private Sub SetBindings()
+        _dtStatus = NewTable("status", "slot", "frags", "ping", "name", "message", "ipaddress", "iport", "qport", "rate")
+        _dtServerInfo = NewTable("serverinfo", "cvar", "value")
+        pk(0) = _dtServerInfo.Columns("cvar")
+        _dtServerInfo.PrimaryKey = pk
+        _dtPlayerInfo = NewTable("playerinfo", "index", "frags", "ping", "name")
+        pk(0) = _dtPlayerInfo.Columns("index")
+        _dtPlayerInfo.PrimaryKey = pk
+        _dtInfo = NewTable("info", "sv_hostname", "gamename", "version", "protocol", "g_gametype", "mapname", _
+                           "sv_maxclients", "fraglimit", "timelimit", "capturelimit", "ping", "rawping")
+        grdStatus.DataSource = _dtStatus
+        grdServerInfo.DataSource = _dtServerInfo
+        grdPlayerInfo.DataSource = _dtPlayerInfo
+        txtHostName.DataBindings.Add("Text", _dtInfo, "sv_hostname")
+        txtGameName.DataBindings.Add("Text", _dtInfo, "gamename")
+        txtVersion.DataBindings.Add("Text", _dtInfo, "version")
+        txtProtocol.DataBindings.Add("Text", _dtInfo, "protocol")
+        txtGameType.DataBindings.Add("Text", _dtInfo, "g_gametype")
+        txtMapName.DataBindings.Add("Text", _dtInfo, "mapname")
+        txtPlayerCount.DataBindings.Add("Text", _dtInfo, "sv_maxclients")
+        txtFragLimit.DataBindings.Add("Text", _dtInfo, "fraglimit")
+        txtTimeLimit.DataBindings.Add("Text", _dtInfo, "timelimit")
+        txtCaptureLimit.DataBindings.Add("Text", _dtInfo, "capturelimit")
+        txtPing.DataBindings.Add("Text", _dtInfo, "ping")
+        barLagMeter.DataBindings.Add("Value", _dtInfo, "rawping")
+        bBadStart = False
+    End Sub
+
+    Private Function NewTable(ByVal sName As String, ByVal ParamArray sColumns() As String) As DataTable
+        NewTable = New DataTable(sName)
+        For Each sColumn As String In sColumns
+            NewTable.Columns.Add(sColumn)
+        Next
+    End Function
+
+    ' After a failed start there are no tables yet.
+    Private Sub ClearDataTable(ByVal dtTable As DataTable)
+        If dtTable IsNot Nothing Then dtTable.Clear()
+    End Sub
 
     'Holds player information such as score, ping and name
     Private Function Add_dtPlayers(ByVal ServerResponse As String) As Boolean
@@ -318,6 +361,9 @@ Partial Public Class Main
         ' Opened modeless, so each click opens another window.
         Dim frmDisplay As New AboutBox()
         frmDisplay.Show()
+    End Sub
+    Private Sub mnuExit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuExit.Click
+        Me.Close()
     End Sub
 #End Region
 
