@@ -35,6 +35,12 @@ Public Module Behind
         Run(control, "OnClick", EventArgs.Empty)
     End Sub
 
+    ''' <summary>A user's choice of a row; a DataGrid takes one once it has a window handle.</summary>
+    Public Sub SelectRow(ByVal grid As DataGrid, ByVal iRow As Integer)
+        grid.Handle.ToString()
+        grid.CurrentRowIndex = iRow
+    End Sub
+
     Public Sub Tick(ByVal f As RCONMaster.Main)
         Run(f, "MainTimer_Tick", f.MainTimer, EventArgs.Empty)
     End Sub

@@ -44,4 +44,89 @@ Public Class StartTests
             Assert.True(f.MainTimer.Enabled)
         End Using
     End Sub
+
+    <Theory>
+    <InlineData("", "Server list not found: Serverlist.xml")>
+    <InlineData("<l><serverlist><address>127.0.0.1:1</address><name>a</name><password>x</password><default>no</default></serverlist></l>", "No server in Serverlist.xml is the default.")>
+    <InlineData("<l><serverlist><address>127.0.0.1</address><name>a</name><password>x</password><default>yes</default></serverlist></l>", "CheckMask02 failed.")>
+    <InlineData("<l><serverlist><address>127.0.0.1:1</address><name>a</name><password>x</password><default>yes</default></serverlist></l>", "No response from 127.0.0.1:1. (error 3)")>
+    Public Sub FailedStartShowsWhyAndDisablesSetServer(ByVal sList As String, ByVal sReason As String)
+        Using f As RCONMaster.Main = Start(0, sList)
+            Assert.Contains(sReason, f.txtLog.Text)
+            Assert.False(f.cmdSetServer.Enabled)
+            Assert.Equal("tabLog", f.tabMain.SelectedTab.Name)
+        End Using
+    End Sub
+
+    <Theory>
+    <InlineData("127.0.0.1:29070", "ProcessAddress passed.")>
+    <InlineData("1.2.3.4:65535", "ProcessAddress passed.")>
+    <InlineData("1.2.3:80", "CheckMask01 failed.")>
+    <InlineData("1.2.3.4:80:1", "CheckMask02 failed.")>
+    <InlineData("1.2.x.4:80", "CheckNumberic failed.")>
+    <InlineData("1.2.3.4:http", "CheckNumberic failed.")>
+    <InlineData("1.2.3.256:80", "CheckIPNumberRange failed.")>
+    <InlineData("10.0.0.1:80", "CheckIPNumberRange failed.")>
+    <InlineData("1.2.3.4:0", "CheckPortNumberRange failed.")>
+    Public Sub ProcessAddressChecksDotsColonNumbersAndRanges(ByVal sAddress As String, ByVal sMessage As String)
+        Using f As New RCONMaster.Main
+            Dim args() As Object = {sAddress, "", 0, ""}
+            Assert.Equal(sMessage = "ProcessAddress passed.", Run(f, "ProcessAddress", args))
+            Assert.Equal(sMessage, args(3))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub HeaderNamesGameTypeAndUnitsAndBucketsThePing()
+        Using server As New StandIn("set g_gametype 8" & vbLf & "set fraglimit 1" & vbLf & "set timelimit 0" & vbLf & "set capturelimit 1" & vbLf),
+              f As RCONMaster.Main = Start(server.Port)
+            Assert.Equal({"Capture the Flag", "1 Frag", "0 Minutes", "1 Capture"}, {f.txtGameType.Text, f.txtFragLimit.Text, f.txtTimeLimit.Text, f.txtCaptureLimit.Text})
+            Assert.Equal({0, 10, 20, 40, 90, 100, 100}, {100, 101, 300, 450, 1000, 1001, -1}.Select(Function(i) f.LagMeterValue(i)))
+            Assert.Equal({"Power Duel", "ERROR"}, {f.GameName("4"), f.GameName("5")})
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SilentServerCountsMissesEmptiesGridsAtTheThirdAndAGoodPollStartsAgain()
+        Dim iPort As Integer
+        Using server As New StandIn, f As RCONMaster.Main = Start(server.Port)
+            iPort = server.Port
+            server.Rcon("quit")
+            server.Proc.WaitForExit()
+            Tick(f)
+            Assert.Equal("No Response (1)", f.txtPing.Text)
+            Tick(f)
+            Assert.Equal("No Response (2)", f.txtPing.Text)
+            Assert.Equal(3, Rows(f.grdStatus).Length)
+            Tick(f)
+            Assert.Equal("No Response (3)", f.txtPing.Text)
+            Assert.Empty(Rows(f.grdStatus))
+            Assert.Empty(Rows(f.grdPlayerInfo))
+            Assert.Contains("Poll 3 failed: No response from 127.0.0.1:" & iPort & ". (error 3)", f.txtLog.Text)
+            Using again As New StandIn(iPort:=iPort)
+                Tick(f)
+                Assert.Equal(3, Rows(f.grdStatus).Length)
+                again.Rcon("killserver")
+            End Using
+            Tick(f)
+            Assert.Equal("No Response (1)", f.txtPing.Text)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub WrongRconPasswordDisablesCommandsUntilARightOne()
+        Using server As New StandIn, f As RCONMaster.Main = Start(server.Port)
+            Rows(f.grdServerList)(0)("password") = "wrong"
+            Click(f.cmdSetServer)
+            Assert.False(f.cmdSendCommand.Enabled)
+            Assert.False(f.MenuStrip1.Enabled)
+            Assert.Empty(Rows(f.grdStatus))
+            Assert.Equal("Players: 3/16", f.txtPlayerCount.Text)
+            Rows(f.grdServerList)(0)("password") = "secret"
+            Click(f.cmdSetServer)
+            Assert.True(f.cmdSendCommand.Enabled)
+            Assert.True(f.MenuStrip1.Enabled)
+            Assert.Equal(3, Rows(f.grdStatus).Length)
+        End Using
+    End Sub
 End Class
