@@ -1,7 +1,3 @@
-Imports System.Reflection
-Imports System.Threading
-Imports Timer = System.Windows.Forms.Timer
-
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 ''' <summary>

@@ -1,5 +1,3 @@
-Imports System.Threading
-
 ''' <summary>
 ''' Runs the stand-in game server (stubs/GameServer) as a process on a port of its own, from the
 ''' shipped server.cfg and any lines added, and keeps each packet it prints.
@@ -12,7 +10,7 @@ Public Class StandIn
     Private ReadOnly Printed As New List(Of String)
 
     Public Sub New(Optional ByVal sAdded As String = "", Optional ByVal iPort As Integer = 0)
-        Port = If(iPort = 0, Interlocked.Increment(LastPort), iPort)
+        Port = If(iPort = 0, Threading.Interlocked.Increment(LastPort), iPort)
         Dim sConfig As String = Path.Combine(Output, "server" & Port & ".cfg")
         File.WriteAllText(sConfig, File.ReadAllText(Path.Combine(Output, "server.cfg")).Replace("29070", Port.ToString) & sAdded)
         Proc = Process.Start(New ProcessStartInfo("mono", """" & Path.Combine(Output, "GameServer.exe") & """ """ & sConfig & """") _
@@ -34,7 +32,7 @@ Public Class StandIn
                 If Printed.Contains(sLine) Then Return True
             End SyncLock
             If Now > until Then Return False
-            Thread.Sleep(20)
+            Threading.Thread.Sleep(20)
         Loop
     End Function
 
