@@ -37,6 +37,11 @@ Public Module Behind
         grid.CurrentRowIndex = iRow
     End Sub
 
+    ''' <summary>The rows of the table a grid shows.</summary>
+    Public Function Rows(ByVal grid As DataGrid) As DataRow()
+        Return CType(grid.DataSource, DataTable).Rows.Cast(Of DataRow).ToArray
+    End Function
+
     Public Sub Tick(ByVal f As RCONMaster.Main)
         Run(f, "MainTimer_Tick", f.MainTimer, EventArgs.Empty)
     End Sub

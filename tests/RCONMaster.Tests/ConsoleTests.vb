@@ -5,7 +5,7 @@ Public Class ConsoleTests
     End Function
 
     Private Shared Function Frags(ByVal f As RCONMaster.Main) As String()
-        Return CType(f.grdStatus.DataSource, DataTable).Rows.Cast(Of DataRow).Select(Function(r) r("frags").ToString).ToArray
+        Return Rows(f.grdStatus).Select(Function(r) r("frags").ToString).ToArray
     End Function
 
     <Fact>

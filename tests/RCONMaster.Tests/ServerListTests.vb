@@ -1,11 +1,7 @@
 ''' <summary>Server List tab: Reload, Save, Set Server and Serverlist.xml.</summary>
 Public Class ServerListTests
-    Private Shared Function List(ByVal f As RCONMaster.Main) As DataTable
-        Return CType(f.grdServerList.DataSource, DataTable)
-    End Function
-
     Private Shared Sub AddEntry(ByVal f As RCONMaster.Main, ByVal sAddress As String, ByVal sName As String)
-        List(f).Rows.Add(sAddress, sName, "secret", "no")
+        CType(f.grdServerList.DataSource, DataTable).Rows.Add(sAddress, sName, "secret", "no")
         SelectRow(f.grdServerList, 1)
     End Sub
 
@@ -15,7 +11,7 @@ Public Class ServerListTests
             File.WriteAllText("Serverlist.xml", File.ReadAllText("Serverlist.xml").Replace("Stand-in Game Server", "Renamed"))
             f.cmdSetServer.Enabled = False
             Click(f.cmdReloadServerList)
-            Assert.Equal("Renamed", List(f).Rows(0)("name"))
+            Assert.Equal("Renamed", Rows(f.grdServerList)(0)("name"))
             Assert.True(f.cmdSetServer.Enabled)
             File.Delete("Serverlist.xml")
             Click(f.cmdReloadServerList)
@@ -26,11 +22,11 @@ Public Class ServerListTests
     <Fact>
     Public Sub SaveWritesTheEditsForReloadAndTheNextStart()
         Using server As New StandIn, f As RCONMaster.Main = Start(server.Port)
-            List(f).Rows(0)("name") = "Edited"
+            Rows(f.grdServerList)(0)("name") = "Edited"
             AddEntry(f, "127.0.0.1:29999", "Second")
             Click(f.cmdWriteServerList)
             Click(f.cmdReloadServerList)
-            Assert.Equal({"Edited", "Second"}, List(f).Rows.Cast(Of DataRow).Select(Function(r) r("name")))
+            Assert.Equal({"Edited", "Second"}, Rows(f.grdServerList).Select(Function(r) r("name")))
             Using again As New RCONMaster.Main
                 Dim args() As Object = {"", 0, "", "", "", 0}
                 Assert.True(Run(again, "FireItUp", args))
@@ -49,7 +45,7 @@ Public Class ServerListTests
             Assert.Equal("RCONMaster - Second", f.Text)
             Assert.Equal("Second Host", f.txtHostName.Text)
             Assert.Equal("Players: 4/16", f.txtPlayerCount.Text)
-            Assert.Equal("Lone", CType(f.grdStatus.DataSource, DataTable).Rows(3)("name"))
+            Assert.Equal("Lone", Rows(f.grdStatus)(3)("name"))
             Assert.Same(f.tabStatus, f.tabMain.SelectedTab)
             Assert.True(f.MainTimer.Enabled)
             Tick(f)
@@ -66,7 +62,7 @@ Public Class ServerListTests
             Assert.Contains("No server set: CheckNumberic failed.", f.txtLog.Text)
             Assert.Equal("tabLog", f.tabMain.SelectedTab.Name)
             Assert.False(f.MainTimer.Enabled)
-            Assert.Empty(CType(f.grdServerInfo.DataSource, DataTable).Rows)
+            Assert.Empty(Rows(f.grdServerInfo))
         End Using
     End Sub
 
@@ -77,7 +73,7 @@ Public Class ServerListTests
             AddEntry(f, "127.0.0.1:" & server.Port, "Found")
             Click(f.cmdSetServer)
             Assert.Equal("RCONMaster - Found", f.Text)
-            Assert.Equal(3, CType(f.grdStatus.DataSource, DataTable).Rows.Count)
+            Assert.Equal(3, Rows(f.grdStatus).Length)
             Assert.Equal("mp/ffa1", f.txtMapName.Text)
         End Using
     End Sub

@@ -1,9 +1,5 @@
 ''' <summary>Start-up and polling: header, Status and Info tabs, Log tab and log files.</summary>
 Public Class StartTests
-    Private Shared Function Rows(ByVal grid As DataGrid) As DataRow()
-        Return CType(grid.DataSource, DataTable).Rows.Cast(Of DataRow).ToArray
-    End Function
-
     <Fact>
     Public Sub StartShowsTheDefaultServerOnEveryTab()
         Using server As New StandIn(iPort:=29070), f As RCONMaster.Main = Start(29070, File.ReadAllText(Path.Combine(Output, "Serverlist.xml")))
