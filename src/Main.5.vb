@@ -158,13 +158,11 @@ Partial Public Class Main
             sCvarArray = sLines(1)
             iPCount = UBound(sLines) - 2
             Dim sPairs() As String = Split(Mid(sCvarArray, 2), "\")
-            _dtServerInfo.BeginLoadData()
             For i As Integer = 0 To UBound(sPairs) - 1 Step 2
                 _dtServerInfo.LoadDataRow(New Object() {sPairs(i), sPairs(i + 1)}, True)
             Next
             _dtServerInfo.LoadDataRow(New Object() {"ping", sUDPPing}, True)
             _dtServerInfo.LoadDataRow(New Object() {"rawping", sUDPPing}, True)
-            _dtServerInfo.EndLoadData()
             Add_dtPlayers(sReturnGetStatus)
             Add_dtInfo()
             Dim usStatus As New UDPSocket(sIPAddress, iIPPort, "RCON " & sPassword & " status", True)

@@ -317,6 +317,9 @@ Partial Public Class Main
                     pName.Add(Trim(Mid(sStatus(i), 1, 3)))
                 End If
             Next
+            ' Under Mono a read-only grid whose table is cleared and refilled stops taking a new
+            ' current row, so the grid lets go of the table until the refill is done.
+            grdStatus.DataSource = Nothing
             dtStatus.Rows.Clear()
             For i As Integer = 0 To playersLine.Count - 1
                 ' Fields sit at fixed 1-based positions. The address field holds "bot" for bots
@@ -353,6 +356,7 @@ Partial Public Class Main
             Console.WriteLine(ex.ToString)
             ParseStatus = False
         End Try
+        grdStatus.DataSource = _dtStatus
     End Function
 #End Region
 

@@ -10,6 +10,8 @@ Public Class StartTests
             Assert.Equal({"-", "-"}, {status(1)("ipaddress"), status(1)("iport")})
             Assert.Equal(3, status.Length)
             Assert.Equal("mp/ffa1", Rows(f.grdServerInfo).Single(Function(r) r("cvar") = "mapname")("value"))
+            f.grdServerInfo.Handle.ToString()
+            Assert.Equal(15, f.grdServerInfo.VisibleRowCount)
             Assert.Equal({"1", "12", "48", "^2Padawan"}, Rows(f.grdPlayerInfo)(0).ItemArray.Select(Function(o) o.ToString))
             Assert.Equal({"^1Stand-in ^7Server", "basejka", "JAmp: v1.0.1.0 linux-i386", "26", "Free For All", "mp/ffa1", "Players: 3/16", "20 Frags", "1 Minute", "0 Captures"},
                          {f.txtHostName.Text, f.txtGameName.Text, f.txtVersion.Text, f.txtProtocol.Text, f.txtGameType.Text, f.txtMapName.Text, f.txtPlayerCount.Text, f.txtFragLimit.Text, f.txtTimeLimit.Text, f.txtCaptureLimit.Text})

@@ -33,6 +33,17 @@ Public Class StatusMenuTests
     End Sub
 
     <Fact>
+    Public Sub AfterAPollTheMenuActsOnThePlayerSelectedThen()
+        Using server As New StandIn, f As RCONMaster.Main = Start(server.Port)
+            SelectRow(f.grdStatus, 1)
+            Tick(f)
+            SelectRow(f.grdStatus, 2)
+            Item(f, "Kick Player").PerformClick()
+            Assert.True(server.Got("RCON secret clientkick 2"))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ItemsThatNeedAnAddressRefuseABotAndSendNothing()
         Using server As New StandIn, f As RCONMaster.Main = Start(server.Port)
             SelectRow(f.grdStatus, 1)
