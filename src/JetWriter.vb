@@ -5,11 +5,14 @@ Public Class JetWriter
     ''' </summary>
     Public Function OpenFile(ByVal FileName As String) As Boolean
         sw = New System.IO.StreamWriter(FileName)
+        Return True
     End Function
     Public Function WriteFile(ByVal FileData As String) As Boolean
         sw.WriteLine(FileData)
+        Return True
     End Function
     Public Function CloseFile() As Boolean
         sw.Close()
+        Return True
     End Function
 End Class

@@ -69,9 +69,10 @@ Partial Public Class Main
                 WriteErrors(iTickCount.ToString, sUDPPing, sErrorMessage, iErrorCode, 2)
                 cmdSetServer.Enabled = False
                 tabMain.SelectTab("tabLog")
+            Else
+                WriteErrors(iTickCount.ToString, sUDPPing, sErrorMessage, iErrorCode, 0)
+                tabMain.SelectTab("tabStatus")
             End If
-            WriteErrors(iTickCount.ToString, sUDPPing, sErrorMessage, iErrorCode, 0)
-            tabMain.SelectTab("tabStatus")
         Else
 
             DebugLogHeader(sIP, iPort, sPass, sName, sDebugHeader)
@@ -293,8 +294,11 @@ Partial Public Class Main
             ' The tick count starts again for the new server. One poll runs at once, so the status
             ' tab has data before the timer starts.
             iTickCount = 0
-            Call ControlLoop(sIP, iPort, sPass, sErrorMessage, iErrorCode, sReturnGetStatus, sReturnStatus)
-            WriteErrors(iTickCount.ToString, sUDPPing, sErrorMessage, iErrorCode, 0)
+            If Not ControlLoop(sIP, iPort, sPass, sErrorMessage, iErrorCode, sReturnGetStatus, sReturnStatus) Then
+                WriteErrors(iTickCount.ToString, sUDPPing, sErrorMessage, iErrorCode, 2)
+            Else
+                WriteErrors(iTickCount.ToString, sUDPPing, sErrorMessage, iErrorCode, 0)
+            End If
             tabMain.SelectTab("tabStatus")
             SetMainTimer()
         End If
@@ -425,12 +429,20 @@ Partial Public Class Main
 
         Catch ex As Exception
             Console.WriteLine(ex.ToString)
+            If Not bBadStart Then StartMainTimer()
             Return False
 
         End Try
     End Function
     Private Function InputData(ByVal sPrompt As String, ByVal sTitle As String) As String
         Return InputBox(sPrompt, sTitle)
+    End Function
+    ''' <summary>
+    ''' Quotes the text of a say, so that a ";" typed in it or in a player's name cannot end the
+    ''' command and start another. A quote in it, which would end the quoted text, becomes "'".
+    ''' </summary>
+    Private Function QuoteText(ByVal sText As String) As String
+        Return Chr(34) & Replace(sText, Chr(34), "'") & Chr(34)
     End Function
     Private Function ParseReturnData(ByVal DataString As String) As String
         '=========================================================================================================================
@@ -526,7 +538,7 @@ Partial Public Class Main
         ' not included.
         sArr = Split(sender.text.ToString, "=")
         sArr(1) = Trim(sArr(1))
-        SendReceiveConsole("svsay To " & sArr(1) & "^7 ;" & InputData("Type a message to send to the server", "Server Say To All"), True, False)
+        SendReceiveConsole("svsay " & QuoteText("To " & sArr(1) & "^7 ;" & InputData("Type a message to send to the server", "Server Say To All")), True, False)
     End Sub
     Private Sub TeamPlay(ByVal sender As Object, ByVal e As EventArgs)
         Dim sArr(0) As String
@@ -573,7 +585,7 @@ Partial Public Class Main
         SendReceiveConsole("quit", True, True)
     End Sub
     Private Sub mnuSayToAll_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuSayToAll.Click
-        SendReceiveConsole("svsay " & InputData("Type a message to send to the server below", "Server Say To All"), True, False)
+        SendReceiveConsole("svsay " & QuoteText(InputData("Type a message to send to the server below", "Server Say To All")), True, False)
     End Sub
 #End Region
 #Region "Player Status Menu"
@@ -645,27 +657,27 @@ Partial Public Class Main
                 SendReceiveConsole("forceteam " & sSlot & " blue", True, True)
             Case "verbal"
                 If BOTCommandError(sAddress) Then Exit Sub
-                SendReceiveConsole("svsay To " & sName & "^7 ;This is warning 1.", True, False)
+                SendReceiveConsole("svsay " & QuoteText("To " & sName & "^7 ;This is warning 1."), True, False)
             Case "verbalspec"
                 If BOTCommandError(sAddress) Then Exit Sub
-                SendReceiveConsole("svsay To " & sName & "^7 ;This is warning 2, you are moved to spectator.", True, False)
+                SendReceiveConsole("svsay " & QuoteText("To " & sName & "^7 ;This is warning 2, you are moved to spectator."), True, False)
                 SendReceiveConsole("forceteam " & sSlot & " spectator", True, True)
             Case "verbalkick"
                 If BOTCommandError(sAddress) Then Exit Sub
-                SendReceiveConsole("svsay To " & sName & "^7 ;This is warning 3, you are kicked.", True, False)
+                SendReceiveConsole("svsay " & QuoteText("To " & sName & "^7 ;This is warning 3, you are kicked."), True, False)
                 SendReceiveConsole("clientkick " & sSlot, True, True)
             Case "verbalbankick"
                 If BOTCommandError(sAddress) Then Exit Sub
-                SendReceiveConsole("svsay To " & sName & "^7 ;This is warning 4, you are banned and kicked.", True, False)
+                SendReceiveConsole("svsay " & QuoteText("To " & sName & "^7 ;This is warning 4, you are banned and kicked."), True, False)
                 SendReceiveConsole("addip " & sAddress, True, True)
                 SendReceiveConsole("clientkick " & sSlot, True, True)
             Case "svsaytoall"
                 sStub = InputBox("What do you want to say to " & sName & " ?")
-                SendReceiveConsole("svsay " & sStub, True, False)
+                SendReceiveConsole("svsay " & QuoteText(sStub), True, False)
             Case "svsaytoplayer"
                 If BOTCommandError(sAddress) Then Exit Sub
                 sStub = InputBox("What do you want to say to " & sName & " ?")
-                SendReceiveConsole("svsay To " & sName & "^7 ;" & sStub, True, False)
+                SendReceiveConsole("svsay " & QuoteText("To " & sName & "^7 ;" & sStub), True, False)
             Case "ban"
                 If BOTCommandError(sAddress) Then Exit Sub
                 SendReceiveConsole("addip " & sAddress, True, True)
@@ -787,14 +799,13 @@ Partial Public Class Main
     Private Function CheckIPNumberRange(ByVal DataString As String, ByRef sErrorMessage As String) As Boolean
         Dim sArr(0) As String
         Try
-            ' Loopback is accepted before the loop because every octet there must be between 1 and
-            ' 255, and its zero octets would fail.
+            ' Loopback is accepted before the loop.
             If DataString = "127.0.0.1" Then Return True
             sArr = Split(DataString, ".")
             For i As Integer = 0 To 3
                 ' Each string octet is converted to a number for the comparison. An empty or
                 ' non-numeric octet throws, and the Catch returns False.
-                If sArr(i) < 1 Or sArr(i) > 255 Then
+                If sArr(i) < 0 Or sArr(i) > 255 Then
                     sErrorMessage = "CheckIPNumberRange failed."
                     Return False
                 End If

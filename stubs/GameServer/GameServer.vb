@@ -1,7 +1,8 @@
 ' Stand-in for a Quake III-engine game server, which can't be had here. It keeps the cvars and
 ' players of a plain text file (`set <cvar> <value>`, `player <score> <ping> <address or bot> <name>`),
 ' answers the out-of-band getstatus and rcon packets that RCONMaster sends, from that state, on
-' 127.0.0.1 only, and prints each packet it gets. Start: mono GameServer.exe <file>
+' 127.0.0.1 only, and prints each packet it gets and each chat line it says.
+' Start: mono GameServer.exe <file>
 Public Module GameServer
     Private ReadOnly Latin1 As Encoding = Encoding.GetEncoding(28591)
     Private ReadOnly Prefix As New String(ChrW(255), 4)
@@ -41,7 +42,12 @@ Public Module GameServer
                     Send(udp, remote, "print" & vbLf & "Bad rconpassword." & vbLf)
                     Continue Do
                 End If
-                Dim sOutput As String = Execute(If(sWords.Length > 2, sWords(2), ""))
+                ' As in the engine's command buffer, a ";" outside quotes ends one command and
+                ' the text after it runs as the next.
+                Dim sOutput As String = ""
+                For Each sPart As String In Regex.Split(If(sWords.Length > 2, sWords(2), ""), ";(?=(?:[^""]*""[^""]*"")*[^""]*$)")
+                    sOutput &= Execute(sPart.Trim)
+                Next
                 For i As Integer = 0 To sOutput.Length - 1 Step 1000
                     Send(udp, remote, "print" & vbLf & Mid(sOutput, i + 1, 1000))
                 Next
@@ -107,7 +113,10 @@ Public Module GameServer
                 target.Team = If(sRest.Contains(" "), sRest.Split(" "c)(1), "free")
                 Return "broadcast: print """ & target.Name & "^7 joined the " & target.Team & " team.\n""" & vbLf
             Case "svsay"
-                Return "broadcast: print ""Server: " & sRest & "\n""" & vbLf
+                ' The quotes around the text are dropped, and the chat line is printed here too.
+                Dim sChat As String = "Server: " & sRest.Trim(""""c)
+                Console.WriteLine(sChat)
+                Return "broadcast: print """ & sChat & "\n""" & vbLf
             Case "map_restart"
                 Players.ForEach(Sub(p) p.Score = 0)
             Case "vstr"

@@ -53,8 +53,8 @@ Public Module Behind
     ''' <summary>What FormClosed runs after the check: the logs get their last line and are closed.</summary>
     Public Sub Finish(ByVal f As RCONMaster.Main)
         For Each sLog As String In {"jlwSystem", "jlwConsole"}
-            Field(f, sLog).WriteFile("Closing Log: " & Now.ToString)
-            Field(f, sLog).CloseFile()
+            Assert.True(Field(f, sLog).WriteFile("Closing Log: " & Now.ToString))
+            Assert.True(Field(f, sLog).CloseFile())
         Next
     End Sub
 
@@ -101,8 +101,8 @@ Public Module Behind
         Dim f As New RCONMaster.Main
         Dim sStamp As String = f.DateStamp(Now.Date.ToString) & "_" & f.TimeStamp(Now.TimeOfDay.ToString)
         Directory.CreateDirectory("logs")
-        Field(f, "jlwSystem").OpenFile("logs\" & sStamp & "_system.log")
-        Field(f, "jlwConsole").OpenFile("logs\" & sStamp & "_console.log")
+        Assert.True(Field(f, "jlwSystem").OpenFile("logs\" & sStamp & "_system.log"))
+        Assert.True(Field(f, "jlwConsole").OpenFile("logs\" & sStamp & "_console.log"))
         Dim started As Boolean = RunOnFields(f, "FireItUp", "sIP", "iPort", "sPass", "sName", "sErrorMessage", "iErrorCode")
         Dim header() As Object = {Field(f, "sIP"), Field(f, "iPort"), Field(f, "sPass"), Field(f, "sName"), ""}
         If started Then Run(f, "SetMasters", header(0), header(1), header(2), header(3))
@@ -115,9 +115,11 @@ Public Module Behind
             If Not RunOnFields(f, "ControlLoop", "MasterIPAddress", "MasterIPPort", "MasterPassword", "sErrorMessage", "iErrorCode", "sReturnGetStatus", "sReturnStatus") Then
                 WriteErrors(f, 2)
                 f.cmdSetServer.Enabled = False
+                f.tabMain.SelectTab("tabLog")
+            Else
+                WriteErrors(f, 0)
+                f.tabMain.SelectTab("tabStatus")
             End If
-            WriteErrors(f, 0)
-            f.tabMain.SelectTab("tabStatus")
         Else
             WriteErrors(f, 1)
             GetType(RCONMaster.Main).GetField("bBadStart", Members).SetValue(f, True)

@@ -61,9 +61,10 @@ Public Class ConsoleTests
             Answer("hi")
             f.mnuSayToPlayer.DropDownItems(2).PerformClick()
             f.mnuKickSinglePlayer.DropDownItems(1).PerformClick()
-            For Each sCommand In {"forceteam 0", "forceteam 0 spectator", "forceteam 2 red", "forceteam 10 blue", "svsay To Kyle^7Katarn^7 ;hi", "clientkick 1"}
+            For Each sCommand In {"forceteam 0", "forceteam 0 spectator", "forceteam 2 red", "forceteam 10 blue", "svsay ""To Kyle^7Katarn^7 ;hi""", "clientkick 1"}
                 Assert.True(server.Got("RCON secret " & sCommand), sCommand)
             Next
+            Assert.True(server.Got("Server: To Kyle^7Katarn^7 ;hi"))
             Assert.Contains("Reborn was kicked", f.txtConsole.Text)
         End Using
     End Sub
@@ -71,9 +72,10 @@ Public Class ConsoleTests
     <Fact>
     Public Sub SayToAllSaysTheTextTyped()
         Using server As New StandIn, f As RCONMaster.Main = Start(server.Port)
-            Answer("hello all")
+            Answer("hello all; gg")
             f.mnuSayToAll.PerformClick()
-            Assert.True(server.Got("RCON secret svsay hello all"))
+            Assert.True(server.Got("RCON secret svsay ""hello all; gg"""))
+            Assert.True(server.Got("Server: hello all; gg"))
             Assert.Contains("Server Say To All", Dialogs)
             Assert.Contains("Return Data Not Expected", f.txtConsole.Text)
         End Using

@@ -64,7 +64,7 @@ Public Class StartTests
     <InlineData("1.2.x.4:80", "CheckNumberic failed.")>
     <InlineData("1.2.3.4:http", "CheckNumberic failed.")>
     <InlineData("1.2.3.256:80", "CheckIPNumberRange failed.")>
-    <InlineData("10.0.0.1:80", "CheckIPNumberRange failed.")>
+    <InlineData("10.0.0.1:80", "ProcessAddress passed.")>
     <InlineData("1.2.3.4:0", "CheckPortNumberRange failed.")>
     Public Sub ProcessAddressChecksDotsColonNumbersAndRanges(ByVal sAddress As String, ByVal sMessage As String)
         Using f As New RCONMaster.Main

@@ -10,12 +10,12 @@ Public Class StatusMenuTests
     <InlineData("Force To Spectator", "forceteam 0 spectator")>
     <InlineData("Force To Red Team", "forceteam 0 red")>
     <InlineData("Force To Blue Team", "forceteam 0 blue")>
-    <InlineData("Warning 1", "svsay To ^2Padawan^7 ;This is warning 1.")>
-    <InlineData("Warning 2", "svsay To ^2Padawan^7 ;This is warning 2, you are moved to spectator.|forceteam 0 spectator")>
-    <InlineData("Warning 3", "svsay To ^2Padawan^7 ;This is warning 3, you are kicked.|clientkick 0")>
-    <InlineData("Warning 4", "svsay To ^2Padawan^7 ;This is warning 4, you are banned and kicked.|addip 127.0.0.1|clientkick 0")>
-    <InlineData("Say To All", "svsay hi")>
-    <InlineData("Say To Player", "svsay To ^2Padawan^7 ;hi")>
+    <InlineData("Warning 1", "svsay ""To ^2Padawan^7 ;This is warning 1.""")>
+    <InlineData("Warning 2", "svsay ""To ^2Padawan^7 ;This is warning 2, you are moved to spectator.""|forceteam 0 spectator")>
+    <InlineData("Warning 3", "svsay ""To ^2Padawan^7 ;This is warning 3, you are kicked.""|clientkick 0")>
+    <InlineData("Warning 4", "svsay ""To ^2Padawan^7 ;This is warning 4, you are banned and kicked.""|addip 127.0.0.1|clientkick 0")>
+    <InlineData("Say To All", "svsay ""hi""")>
+    <InlineData("Say To Player", "svsay ""To ^2Padawan^7 ;hi""")>
     <InlineData("Kick Player", "clientkick 0")>
     <InlineData("Ban IP Address", "addip 127.0.0.1")>
     <InlineData("Ban IP Addresss and Kick Player", "addip 127.0.0.1|clientkick 0")>
@@ -28,6 +28,7 @@ Public Class StatusMenuTests
             For Each sCommand In sCommands.Split("|"c)
                 Assert.True(server.Got("RCON secret " & sCommand), sCommand)
                 Assert.Contains(":> " & f.RemoveCodes(sCommand), f.txtConsole.Text)
+                If sCommand.StartsWith("svsay") Then Assert.True(server.Got("Server: " & sCommand.Substring(6).Trim(""""c)), sCommand)
             Next
         End Using
     End Sub
