@@ -1,5 +1,6 @@
 Imports System.Data
 Imports System.Threading
+Imports System.Media
 
 Partial Public Class Main
     Inherits System.Windows.Forms.Form

@@ -1,4 +1,0 @@
-Imports System.Media
-Partial Public Class Main
-    Inherits System.Windows.Forms.Form
-End Class
