@@ -281,7 +281,7 @@ Partial Public Class Main
                 _dtStatus.Clear()
                 Return False
             End If
-            sUDPRetrunData = DataString
+            sUDPReturnData = DataString
             ReturnDataString = DataString
             ' The raw reply keeps bare line feeds. Only the returned copy gets CrLf, which Windows
             ' text boxes need to break lines.

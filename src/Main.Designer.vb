@@ -7,8 +7,8 @@ Partial Public Class Main
     Private Sub InitializeComponent()
         Me.components = New System.ComponentModel.Container()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(Main))
-        Dim tbStPlayers As System.Windows.Forms.TabPage
-        Dim tbStLog As System.Windows.Forms.TabPage
+        Dim tabServerList As System.Windows.Forms.TabPage
+        Dim tabLog As System.Windows.Forms.TabPage
         Me.cmdSetServer = New System.Windows.Forms.Button()
         Me.cmdWriteServerList = New System.Windows.Forms.Button()
         Me.grdServerList = New System.Windows.Forms.DataGrid()
@@ -111,11 +111,11 @@ Partial Public Class Main
         Me.mnuAbout = New System.Windows.Forms.ToolStripMenuItem()
         Me.MainTimer = New System.Windows.Forms.Timer(Me.components)
         Me.ToolTip1 = New System.Windows.Forms.ToolTip(Me.components)
-        tbStPlayers = New System.Windows.Forms.TabPage()
-        tbStLog = New System.Windows.Forms.TabPage()
-        tbStPlayers.SuspendLayout()
+        tabServerList = New System.Windows.Forms.TabPage()
+        tabLog = New System.Windows.Forms.TabPage()
+        tabServerList.SuspendLayout()
         CType(Me.grdServerList, System.ComponentModel.ISupportInitialize).BeginInit()
-        tbStLog.SuspendLayout()
+        tabLog.SuspendLayout()
         CType(Me.grdStatus, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.grpHostInfo.SuspendLayout()
         Me.tabMain.SuspendLayout()
@@ -127,19 +127,19 @@ Partial Public Class Main
         Me.MenuStrip1.SuspendLayout()
         Me.SuspendLayout()
         '
-        'tbStPlayers
+        'tabServerList
         '
-        tbStPlayers.Controls.Add(Me.cmdSetServer)
-        tbStPlayers.Controls.Add(Me.cmdWriteServerList)
-        tbStPlayers.Controls.Add(Me.grdServerList)
-        tbStPlayers.Controls.Add(Me.cmdReloadServerList)
-        tbStPlayers.Location = New System.Drawing.Point(4, 22)
-        tbStPlayers.Name = "tabServerList"
-        tbStPlayers.Padding = New System.Windows.Forms.Padding(3)
-        tbStPlayers.Size = New System.Drawing.Size(676, 434)
-        tbStPlayers.TabIndex = 2
-        tbStPlayers.Text = "Server List"
-        tbStPlayers.UseVisualStyleBackColor = True
+        tabServerList.Controls.Add(Me.cmdSetServer)
+        tabServerList.Controls.Add(Me.cmdWriteServerList)
+        tabServerList.Controls.Add(Me.grdServerList)
+        tabServerList.Controls.Add(Me.cmdReloadServerList)
+        tabServerList.Location = New System.Drawing.Point(4, 22)
+        tabServerList.Name = "tabServerList"
+        tabServerList.Padding = New System.Windows.Forms.Padding(3)
+        tabServerList.Size = New System.Drawing.Size(676, 434)
+        tabServerList.TabIndex = 2
+        tabServerList.Text = "Server List"
+        tabServerList.UseVisualStyleBackColor = True
         '
         'cmdSetServer
         '
@@ -226,16 +226,16 @@ Partial Public Class Main
         Me.cmdReloadServerList.Text = "Reload"
         Me.cmdReloadServerList.UseVisualStyleBackColor = True
         '
-        'tbStLog
+        'tabLog
         '
-        tbStLog.Controls.Add(Me.txtLog)
-        tbStLog.Location = New System.Drawing.Point(4, 22)
-        tbStLog.Name = "tabLog"
-        tbStLog.Padding = New System.Windows.Forms.Padding(3)
-        tbStLog.Size = New System.Drawing.Size(676, 434)
-        tbStLog.TabIndex = 3
-        tbStLog.Text = "Log"
-        tbStLog.UseVisualStyleBackColor = True
+        tabLog.Controls.Add(Me.txtLog)
+        tabLog.Location = New System.Drawing.Point(4, 22)
+        tabLog.Name = "tabLog"
+        tabLog.Padding = New System.Windows.Forms.Padding(3)
+        tabLog.Size = New System.Drawing.Size(676, 434)
+        tabLog.TabIndex = 3
+        tabLog.Text = "Log"
+        tabLog.UseVisualStyleBackColor = True
         '
         'txtLog
         '
@@ -648,11 +648,11 @@ Partial Public Class Main
         Me.tabMain.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
                     Or System.Windows.Forms.AnchorStyles.Left) _
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.tabMain.Controls.Add(tbStPlayers)
+        Me.tabMain.Controls.Add(tabServerList)
         Me.tabMain.Controls.Add(Me.tabStatus)
         Me.tabMain.Controls.Add(Me.tabInfo)
         Me.tabMain.Controls.Add(Me.tabConsole)
-        Me.tabMain.Controls.Add(tbStLog)
+        Me.tabMain.Controls.Add(tabLog)
         Me.tabMain.Location = New System.Drawing.Point(7, 106)
         Me.tabMain.Name = "tabMain"
         Me.tabMain.SelectedIndex = 0
@@ -990,10 +990,10 @@ Partial Public Class Main
         Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
         Me.Name = "ServerMonitor"
         Me.Text = "ServerMonitor"
-        tbStPlayers.ResumeLayout(False)
+        tabServerList.ResumeLayout(False)
         CType(Me.grdServerList, System.ComponentModel.ISupportInitialize).EndInit()
-        tbStLog.ResumeLayout(False)
-        tbStLog.PerformLayout()
+        tabLog.ResumeLayout(False)
+        tabLog.PerformLayout()
         CType(Me.grdStatus, System.ComponentModel.ISupportInitialize).EndInit()
         Me.grpHostInfo.ResumeLayout(False)
         Me.tabMain.ResumeLayout(False)

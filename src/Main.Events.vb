@@ -145,8 +145,8 @@ Partial Public Class Main
                                  ByRef sReturnGetStatus As String, ByRef sReturnStatus As String) As Boolean
         Try
             Dim usGetStatus As New UDPSocket(sIPAddress, iIPPort, "getstatus")
-            bUDPSucess = usGetStatus.Success
-            If Not bUDPSucess Then
+            bUDPSuccess = usGetStatus.Success
+            If Not bUDPSuccess Then
                 sErrorMessage = "No response from " & sIPAddress & ":" & iIPPort & "."
                 iErrorCode = usGetStatus.ErrorCode
                 Return False
@@ -169,7 +169,7 @@ Partial Public Class Main
             Dim usStatus As New UDPSocket(sIPAddress, iIPPort, "RCON " & sPassword & " status", True)
             bRCONFailed = False
             ' ParseStatus reads the reply with its bare line feeds, which PreParseStatus keeps.
-            If PreParseStatus(usStatus.ReturnData, sReturnStatus) Then ParseStatus(sUDPRetrunData)
+            If PreParseStatus(usStatus.ReturnData, sReturnStatus) Then ParseStatus(sUDPReturnData)
             ProcessRCONFailed()
             iTimeOutCount = 0
             Return True
@@ -403,7 +403,7 @@ Partial Public Class Main
     ''' <summary>
     ''' This stops polling so that the command's UDP exchange does not overlap a status poll. The
     ''' packet text is "RCON &lt;password&gt; &lt;command&gt;". It returns True whenever no
-    ''' exception is thrown, even if the send failed; the send result goes to bUDPSucess.
+    ''' exception is thrown, even if the send failed; the send result goes to bUDPSuccess.
     ''' </summary>
     Private Function SendReceiveConsole(ByVal CommandToSend As String, ByVal PacketFlag As Boolean, ByVal ReturnData As Boolean) As Boolean
         Try
@@ -415,7 +415,7 @@ Partial Public Class Main
 
             OutputToConsole(RemoveCodes(sConsoleLineEntry))
             OutputToDebugConsole(RemoveCodes(sConsoleLineEntry))
-            bUDPSucess = usEcho.Success
+            bUDPSuccess = usEcho.Success
             If ReturnData Then
                 OutputToConsole(ParseReturnData(usEcho.ReturnData))
                 OutputToDebugConsole(ParseReturnData(usEcho.ReturnData))
@@ -492,7 +492,7 @@ Partial Public Class Main
         txtConsole.Text = txtConsole.Text & DataString & vbCrLf
         jlwConsole.WriteFile(DataString)
     End Sub
-    Private Sub txtOutput_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtConsole.TextChanged
+    Private Sub txtConsole_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtConsole.TextChanged
         ' At 25000 characters the box is emptied so it cannot grow without limit. Setting Text
         ' raises TextChanged again with length 0. The log file written by OutputToConsole keeps
         ' the full text.
@@ -509,7 +509,7 @@ Partial Public Class Main
         jlwSystem.WriteFile(DataString)
         Console.WriteLine(DataString)
     End Sub
-    Private Sub txtDebugLog_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtLog.TextChanged
+    Private Sub txtLog_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtLog.TextChanged
         ' The same 25000-character limit applies to the debug box, whose full text goes to the
         ' system log.
         If Len(txtLog.Text) >= 25000 Then txtLog.Text = ""
@@ -590,53 +590,53 @@ Partial Public Class Main
 #End Region
 #Region "Player Status Menu"
     Private Sub cnmForceTeamPlay_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cxmnuForceToPlay.Click
-        subPlayerStausContextMenu("play")
+        subPlayerStatusContextMenu("play")
     End Sub
     Private Sub cnmForceTeamSpec_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cxmnuForceToSpec.Click
-        subPlayerStausContextMenu("spec")
+        subPlayerStatusContextMenu("spec")
     End Sub
     Private Sub cnmForceTeamBlue_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cxmnuForceToBlue.Click
-        subPlayerStausContextMenu("blue")
+        subPlayerStatusContextMenu("blue")
     End Sub
     Private Sub cnmForceTeamRed_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cxmnuForceToRed.Click
-        subPlayerStausContextMenu("red")
+        subPlayerStatusContextMenu("red")
     End Sub
     Private Sub cnmVerbalWarning_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cxmnuWarning1.Click
-        subPlayerStausContextMenu("verbal")
+        subPlayerStatusContextMenu("verbal")
     End Sub
     Private Sub cnmVerbalWarningSpec_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cxmnuWarning2.Click
-        subPlayerStausContextMenu("verbalspec")
+        subPlayerStatusContextMenu("verbalspec")
     End Sub
     Private Sub cnmVerbalWarningKick_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cxmnuWarning3.Click
-        subPlayerStausContextMenu("verbalkick")
+        subPlayerStatusContextMenu("verbalkick")
     End Sub
     Private Sub cnmVerbalWarningBanKick_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cxmnuWarning4.Click
-        subPlayerStausContextMenu("verbalbankick")
+        subPlayerStatusContextMenu("verbalbankick")
     End Sub
     Private Sub cnmSayToAll_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cxmnuSayToAll.Click
-        subPlayerStausContextMenu("svsaytoall")
+        subPlayerStatusContextMenu("svsaytoall")
     End Sub
     Private Sub cnmSayTo_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cxmnuSayToPlayer.Click
-        subPlayerStausContextMenu("svsaytoplayer")
+        subPlayerStatusContextMenu("svsaytoplayer")
     End Sub
     Private Sub cnmClientKick_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cxmnuKickPlayer.Click
-        subPlayerStausContextMenu("kick")
+        subPlayerStatusContextMenu("kick")
     End Sub
     Private Sub cnmBanClientKick_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cxmnuBanKick.Click
-        subPlayerStausContextMenu("bankick")
+        subPlayerStatusContextMenu("bankick")
     End Sub
     Private Sub cnmBan_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cxmnuBan.Click
-        subPlayerStausContextMenu("ban")
+        subPlayerStatusContextMenu("ban")
     End Sub
     Private Sub cnmUnBan_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cxmnuUnBan.Click
-        subPlayerStausContextMenu("unban")
+        subPlayerStatusContextMenu("unban")
     End Sub
     ''' <summary>
     ''' This reads slot, name and ip address from the selected grid row. As above, the grid row
     ''' index must match the dtStatus row order. Slot goes through CInt, so commands get a plain
     ''' integer.
     ''' </summary>
-    Private Sub subPlayerStausContextMenu(ByVal mode As String)
+    Private Sub subPlayerStatusContextMenu(ByVal mode As String)
         Dim sAddress, sStub, sSlot, sName As String
         grdStatus.Refresh()
         Dim dr As DataRow = dtStatus.Rows(grdStatus.CurrentRowIndex)

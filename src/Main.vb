@@ -183,9 +183,9 @@ Partial Public Class Main
     Private sPlayerArray() As String
 
     'Holds the UDP sucess bool from "UDPGetStatus"
-    Private bUDPSucess As Boolean
+    Private bUDPSuccess As Boolean
     'Holds the data returned from UDPGetStatus
-    Private sUDPRetrunData As String
+    Private sUDPReturnData As String
     'Holds the ping from UDPGetStatus
     Private sUDPPing As String
 
