@@ -295,12 +295,10 @@ Partial Public Class Main
 
     'Parsed data from the UDP Data in RCON Status
     Private Function ParseStatus(ByVal DataString As String) As Boolean
-        Dim statusRow As DataRow
         Try
             Dim sStatus() As String = DataString.Split(ControlChars.Lf)
             Dim _scode As String
             Dim playersLine As New ArrayList
-            Dim pName As New ArrayList
             Dim _itemArray(8) As Object
             Dim _ipArray(1) As String
 
@@ -314,7 +312,6 @@ Partial Public Class Main
                 ElseIf _scode = "---" Then
                 Else
                     playersLine.Add(sStatus(i))
-                    pName.Add(Trim(Mid(sStatus(i), 1, 3)))
                 End If
             Next
             ' Under Mono a read-only grid whose table is cleared and refilled stops taking a new
@@ -347,7 +344,7 @@ Partial Public Class Main
                     _itemArray(3) = RemoveCodes(CStr(_itemArray(3)))
                 End If
                 _dtStatus.BeginLoadData()
-                statusRow = _dtStatus.LoadDataRow(_itemArray, True)
+                _dtStatus.LoadDataRow(_itemArray, True)
                 _dtStatus.EndLoadData()
             Next
 

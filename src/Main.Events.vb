@@ -340,9 +340,7 @@ Partial Public Class Main
                 ' The "slot = name" text is parsed back by KickPlayer, SayToPlayer and the Team
                 ' handlers, which split on "=". Those handlers must change together with this
                 ' format.
-                Dim sTemp As String = sSlot(Loop1) & " = " & sNames(Loop1)
-
-                PopUps(Loop1) = sTemp
+                PopUps(Loop1) = sSlot(Loop1) & " = " & sNames(Loop1)
             Next Loop1
 
             Array.Sort(PopUps)
@@ -350,15 +348,10 @@ Partial Public Class Main
             For iloop = 0 To PopUps.Length - 1
                 sEntry = PopUps(iloop)
                 mnuKickSinglePlayer.DropDownItems.Add(sEntry, FakeImage, evntKickPlayer)
-                Dim sEntry1 As String = PopUps(iloop)
                 mnuSayToPlayer.DropDownItems.Add(sEntry, FakeImage, evntSayToPlayer)
-                Dim sEntry5 As String = PopUps(iloop)
                 mnuToPlay.DropDownItems.Add(sEntry, FakeImage, evntTeamPlay)
-                Dim sEntry6 As String = PopUps(iloop)
                 mnuToSpec.DropDownItems.Add(sEntry, FakeImage, evntTeamSpec)
-                Dim sEntry4 As String = PopUps(iloop)
                 mnuToRed.DropDownItems.Add(sEntry, FakeImage, evntTeamRed)
-                Dim sEntry3 As String = PopUps(iloop)
                 mnuToBlue.DropDownItems.Add(sEntry, FakeImage, evntTeamBlue)
             Next iloop
 
@@ -710,14 +703,12 @@ Partial Public Class Main
         Try
             'test for valid number of '.' characters
             If Not CheckMask01(sAddress, sErrorMessage) Then
-                sErrorMessage = sErrorMessage
                 sIPAddress = ""
                 iPort = 0
                 Return False
             End If
             'test for valid number of ':' characters
             If Not CheckMask02(sAddress, sErrorMessage) Then
-                sErrorMessage = sErrorMessage
                 sIPAddress = ""
                 iPort = 0
                 Return False
@@ -726,21 +717,17 @@ Partial Public Class Main
             Dim sArr() As String = Split(sAddress, ":")
             ' The dots are removed so that the whole host can be tested as one number.
             If Not CheckNumberic(sArr(0).Replace(".", ""), sErrorMessage) Then
-                sErrorMessage = sErrorMessage
                 Return False
             End If
             If Not CheckNumberic(sArr(1), sErrorMessage) Then
-                sErrorMessage = sErrorMessage
                 Return False
             End If
             'check range of numbers
             If Not CheckIPNumberRange(sArr(0), sErrorMessage) Then
-                sErrorMessage = sErrorMessage
                 Return False
             End If
             'check range of numbers
             If Not CheckPortNumberRange(sArr(1), sErrorMessage) Then
-                sErrorMessage = sErrorMessage
                 Return False
             End If
             sErrorMessage = "ProcessAddress passed."

@@ -68,7 +68,6 @@ Public Class UDPSocket
             End If
             _Ping = Environment.TickCount - SPing
             CloseIt()
-            Me.Finalize()
         Catch ex As Exception
             _Success = False
             _ErrorCode = 1
@@ -80,7 +79,7 @@ Public Class UDPSocket
             ' On UDP, Connect only sets the default peer for Send.
             sock.Connect(Host)
             Dim sendbuf As Byte() = System.Text.Encoding.Default.GetBytes(sCommandToSend)
-            Dim bytesSent As Integer = sock.Send(sendbuf)
+            sock.Send(sendbuf)
             _Success = True
             Return True
         Catch ex As Exception
