@@ -205,7 +205,7 @@ Partial Public Class Main
                 Return 0
             Case 101 To 200
                 Return 10
-            Case 101 To 300
+            Case 201 To 300
                 Return 20
             Case 301 To 400
                 Return 30
@@ -337,9 +337,6 @@ Partial Public Class Main
                 _itemArray(6) = _ipArray(1)
                 _itemArray(7) = Trim(Mid(CStr(playersLine(i)), 62, 5))
                 _itemArray(8) = Trim(Mid(CStr(playersLine(i)), 68, 5))
-                If bFilterNames Then
-                    _itemArray(3) = RemoveCodes(CStr(_itemArray(3)))
-                End If
                 If bFilterNames Then
                     _itemArray(3) = RemoveCodes(CStr(_itemArray(3)))
                 End If
